@@ -1,0 +1,110 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Base of the tests: each test gets a fresh working folder, starts the program's Form1 in it, and
+''' answers the prompts the program shows (message boxes and file dialogs) from a timer.
+''' </summary>
+Public MustInherit Class MemoTest
+    Implements IDisposable
+
+    ''' <summary>The padding kousin appends to every stored memo.</summary>
+    Protected Const Pad As String = " 　   　 "
+    Protected ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+    ''' <summary>Titles of the prompts shown so far, in order.</summary>
+    Protected ReadOnly Prompts As New List(Of String)
+    Private ReadOnly answers As New Queue(Of String)
+    Private WithEvents Answerer As New Timer With {.Interval = 50}
+    Protected F As Form1
+    Private failure As Exception
+
+    Sub New()
+        Directory.CreateDirectory(Folder)
+        Environment.CurrentDirectory = Folder
+        AddHandler Application.ThreadException, AddressOf Failed
+        Answerer.Start()
+    End Sub
+
+    ''' <summary>An exception in an event handler, kept to fail the test at its end.</summary>
+    Private Sub Failed(sender As Object, e As Threading.ThreadExceptionEventArgs)
+        failure = If(failure, e.Exception)
+    End Sub
+
+    ''' <summary>Writes memodata.had and intdata.had the way the program stores them.</summary>
+    Protected Sub Store(ParamArray memos() As String)
+        File.WriteAllText("memodata.had", String.Concat(memos.Select(Function(m) """" & m.Replace("""", "好　H a　 o") & """,")))
+        File.WriteAllText("intdata.had", memos.Length & ",")
+    End Sub
+
+    ''' <summary>The entries of memodata.had as written (quotes still swapped out), newest first.</summary>
+    Protected Function Stored() As String()
+        Dim parts = File.ReadAllText("memodata.had").Split(""""c)
+        Return Enumerable.Range(0, parts.Length \ 2).Select(Function(i) parts(2 * i + 1)).ToArray()
+    End Function
+
+    Protected Function Count() As String
+        Return File.ReadAllText("intdata.had")
+    End Function
+
+    ''' <summary>Creates and shows Form1 as the program does, answering the prompts given.</summary>
+    Protected Function Start(ParamArray buttons() As String) As Form1
+        Answer(buttons)
+        F = New Form1
+        F.Show()
+        Pump()
+        Return F
+    End Function
+
+    ''' <summary>
+    ''' Queues answers for the next prompts: a button caption (Yes, No, Cancel, OK) for a message
+    ''' box, or a path for a file dialog.
+    ''' </summary>
+    Protected Sub Answer(ParamArray buttons() As String)
+        For Each b In buttons
+            answers.Enqueue(b)
+        Next
+    End Sub
+
+    Private Sub Answerer_Tick(sender As Object, e As EventArgs) Handles Answerer.Tick
+        For Each dialog As Form In Application.OpenForms
+            If dialog.Modal Then
+                Prompts.Add(dialog.Text)
+                Dim reply = If(answers.Count > 0, answers.Dequeue(), "unexpected")
+                Dim name = dialog.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                If name IsNot Nothing AndAlso reply <> "Cancel" Then
+                    name.Text = reply
+                    CType(dialog.AcceptButton, Button).PerformClick()
+                Else
+                    Dim buttons = dialog.Controls.OfType(Of Button)()
+                    If reply = "unexpected" Then Prompts(Prompts.Count - 1) &= " (unexpected)"
+                    If buttons.Any(Function(b) b.Text = reply) Then buttons.First(Function(b) b.Text = reply).PerformClick() Else buttons.Last().PerformClick()
+                End If
+                Exit For
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Lets the program's timers and messages run for a while.</summary>
+    Protected Sub Pump(Optional ms As Integer = 600)
+        Dim until = Now.AddMilliseconds(ms)
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop While Now < until
+    End Sub
+
+    ''' <summary>The memo box of the selected tab.</summary>
+    Protected Function Memo() As RichTextBox
+        Return CType(F.TabControl1.SelectedTab.Controls(0), RichTextBox)
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Answerer.Stop()
+        RemoveHandler Application.ThreadException, AddressOf Failed
+        For Each form In Application.OpenForms.Cast(Of Form).ToArray()
+            form.Dispose()
+        Next
+        Environment.CurrentDirectory = Path.GetTempPath()
+        Directory.Delete(Folder, True)
+        If failure IsNot Nothing Then Throw New Exception("A handler failed", failure)
+    End Sub
+End Class

@@ -1,0 +1,32 @@
+''' <summary>Job 1: first start and load.</summary>
+Public Class StartTests
+    Inherits MemoTest
+
+    <Fact>
+    Sub FirstStartWritesTheIntroMemo()
+        Start("OK")
+        Assert.Equal({"ATta! 初回起動"}, Prompts)
+        Assert.StartsWith("「あった！」　簡単な説明", Stored().Single())
+        Assert.Equal("1,", Count())
+        Assert.Equal("登録件数 1 件", F.StatusBarKensuu.Text)
+    End Sub
+
+    <Fact>
+    Sub EmptyDataFileIsRebuilt()
+        File.WriteAllText("memodata.had", "")
+        Start("OK")
+        Assert.Equal({"ATta! 登録メモ０件"}, Prompts)
+        Assert.StartsWith("「あった！」　簡単な説明", Stored().Single())
+        Assert.Equal("1,", Count())
+        Assert.Equal("登録件数 1 件", F.StatusBarKensuu.Text)
+    End Sub
+
+    <Fact>
+    Sub StoredMemosLoadWithTheirQuotes()
+        Store("say ""hi""" & vbCrLf & "twice", "second")
+        Start()
+        Assert.Empty(Prompts)
+        Assert.Equal({"say ""hi""" & vbCrLf & "twice", "second"}, F.dat)
+        Assert.Equal("登録件数 2 件", F.StatusBarKensuu.Text)
+    End Sub
+End Class
