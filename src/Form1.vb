@@ -352,7 +352,7 @@ Public Class Form1
             ListBox1.SelectedIndex = 0
         Else
             dat2 = dat
-            arr = dat2
+            If arr Is Nothing Then arr = dat2
             dat2 = Filter(dat2, TextBox1.Text, True)
             If dat2.Length = 0 Then
                 MsgBox("検索結果はありません！ひとつ前の検索結果に戻ります。", MsgBoxStyle.OKOnly, "ATta! 検索結果なし")
@@ -529,6 +529,8 @@ Public Class Form1
             Start = 0
             Start = rt.Find(strr, Start, RichTextBoxFinds.None)
         End If
+        ' Mono's Find returns the position without selecting the text.
+        If Start <> -1 Then rt.Select(Start, strr.Length)
         rt.Focus()
         Start = Start + strr.Length()
     End Sub

@@ -9,6 +9,8 @@ Public MustInherit Class MemoTest
 
     ''' <summary>The padding kousin appends to every stored memo.</summary>
     Protected Const Pad As String = " 　   　 "
+    ''' <summary>The header line of the To Do memo.</summary>
+    Protected Const Todo As String = " あった！  <<To Do Memo>>　 　　    　 　"
     Protected ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     ''' <summary>Titles of the prompts shown so far, in order.</summary>
     Protected ReadOnly Prompts As New List(Of String)
@@ -92,6 +94,39 @@ Public MustInherit Class MemoTest
         Loop While Now < until
     End Sub
 
+    ''' <summary>Clicks a button as the user does (it takes the focus first), answering the prompts given.</summary>
+    Protected Sub Click(target As Button, ParamArray buttons() As String)
+        Answer(buttons)
+        target.Focus()
+        target.PerformClick()
+    End Sub
+
+    ''' <summary>Lists every memo as a user does (検索 with an empty search box) and selects rows.</summary>
+    Protected Sub ListAndSelect(ParamArray rows() As Integer)
+        F.TextBox1.Focus()
+        F.TextBox1.Text = ""
+        Click(F.ButtonKensaku)
+        F.ListBox1.ClearSelected()
+        For Each r In rows
+            F.ListBox1.SetSelected(r, True)
+        Next
+    End Sub
+
+    ''' <summary>Raises a control's event as the user's action does (DoubleClick, MouseDown, DragDrop, ...).</summary>
+    Protected Sub Raise(target As Control, name As String, e As EventArgs)
+        GetType(Control).GetMethod("On" & name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, {e})
+    End Sub
+
+    ''' <summary>The texts of the list shown by 検索 or 絞込み.</summary>
+    Protected Function Listed() As String()
+        Return F.ListBox1.Items.Cast(Of String).ToArray()
+    End Function
+
+    ''' <summary>The titles of the tabs.</summary>
+    Protected Function Tabs() As String()
+        Return F.TabControl1.TabPages.Cast(Of TabPage).Select(Function(t) t.Text).ToArray()
+    End Function
+
     ''' <summary>The memo box of the selected tab.</summary>
     Protected Function Memo() As RichTextBox
         Return CType(F.TabControl1.SelectedTab.Controls(0), RichTextBox)
@@ -103,6 +138,7 @@ Public MustInherit Class MemoTest
         For Each form In Application.OpenForms.Cast(Of Form).ToArray()
             form.Dispose()
         Next
+        Pump(100)
         Environment.CurrentDirectory = Path.GetTempPath()
         Directory.Delete(Folder, True)
         If failure IsNot Nothing Then Throw New Exception("A handler failed", failure)
