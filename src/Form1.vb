@@ -1161,6 +1161,10 @@ Public Class Form1
     ByVal e As System.Drawing.Printing.PrintPageEventArgs) _
     Handles PrintDocument1.PrintPage
 
+        ' Under Mono, text measured in Display units comes out shorter than it is drawn, and lines
+        ' are lost between pages. Points scaled to 1/100 inch give the same page in both.
+        e.Graphics.PageUnit = GraphicsUnit.Point
+        e.Graphics.ScaleTransform(0.72F, 0.72F)
         '印字する文字列を描画する領域 
         Dim rectBounds As New RectangleF(e.MarginBounds.Left, _
                                          e.MarginBounds.Top, _
@@ -1594,6 +1598,7 @@ Public Class Form1
                 dhidat = cn
                 Call hozonkakikomi()
             Else
+                dhidat = cn - 1
                 rt.Focus()
             End If
         End If
@@ -1652,9 +1657,8 @@ Public Class Form1
         hoza = StrReverse(hoza)
         izta = hoza + ".ahi"
         If Strings.Left(StrReverse(oda), 4) = "dah." Then
-            ' For memodata.had, the count comes from intdata.had, found by relative name in the
-            ' current directory.
-            izta = "intdata.had"
+            ' For memodata.had, the count comes from the intdata.had beside it.
+            izta = IO.Path.Combine(IO.Path.GetDirectoryName(oda), "intdata.had")
         End If
         If Dir(izta, FileAttribute.Normal) = "" Then
             MsgBox("""" + izta + """" + " と言う名前のファイルが見つかりません！" + vbCrLf + _

@@ -187,6 +187,10 @@ Public Class Form2
 
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
 
+        ' Under Mono, text measured in Display units comes out shorter than it is drawn, and lines
+        ' are lost between pages. Points scaled to 1/100 inch give the same page in both.
+        e.Graphics.PageUnit = GraphicsUnit.Point
+        e.Graphics.ScaleTransform(0.72F, 0.72F)
         Dim chars, lines As Integer
         Dim drawingrect As New RectangleF(e.MarginBounds.Left, e.MarginBounds.Top, e.MarginBounds.Width, e.MarginBounds.Height)
         ' One line height is taken off the measuring area so the last line drawn is not cut at the

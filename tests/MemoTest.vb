@@ -11,13 +11,22 @@ Public MustInherit Class MemoTest
     Protected Const Pad As String = " 　   　 "
     ''' <summary>The header line of the To Do memo.</summary>
     Protected Const Todo As String = " あった！  <<To Do Memo>>　 　　    　 　"
-    Protected ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+    ''' <summary>
+    ''' The test's working folder. The folders stay until the next run: Mono's file dialogs open in
+    ''' the last folder used and stop with a notice when it is gone.
+    ''' </summary>
+    Protected ReadOnly Folder As String = Path.Combine(Base, Path.GetRandomFileName())
+    Private Shared ReadOnly Base As String = Path.Combine(Path.GetTempPath(), "attamdi-tests")
     ''' <summary>Titles of the prompts shown so far, in order.</summary>
     Protected ReadOnly Prompts As New List(Of String)
     Private ReadOnly answers As New Queue(Of String)
     Private WithEvents Answerer As New Timer With {.Interval = 50}
     Protected F As Form1
     Private failure As Exception
+
+    Shared Sub New()
+        If Directory.Exists(Base) Then Directory.Delete(Base, True)
+    End Sub
 
     Sub New()
         Directory.CreateDirectory(Folder)
@@ -67,22 +76,23 @@ Public MustInherit Class MemoTest
     End Sub
 
     Private Sub Answerer_Tick(sender As Object, e As EventArgs) Handles Answerer.Tick
-        For Each dialog As Form In Application.OpenForms
-            If dialog.Modal Then
-                Prompts.Add(dialog.Text)
-                Dim reply = If(answers.Count > 0, answers.Dequeue(), "unexpected")
-                Dim name = dialog.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
-                If name IsNot Nothing AndAlso reply <> "Cancel" Then
-                    name.Text = reply
-                    CType(dialog.AcceptButton, Button).PerformClick()
-                Else
-                    Dim buttons = dialog.Controls.OfType(Of Button)()
-                    If reply = "unexpected" Then Prompts(Prompts.Count - 1) &= " (unexpected)"
-                    If buttons.Any(Function(b) b.Text = reply) Then buttons.First(Function(b) b.Text = reply).PerformClick() Else buttons.Last().PerformClick()
-                End If
-                Exit For
-            End If
-        Next
+        Dim dialog = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal)
+        If dialog Is Nothing Then Return
+        Dim buttons = dialog.Controls.OfType(Of Button)(), reply = If(answers.Count > 0, answers.Dequeue(), "")
+        Dim press As IButtonControl = buttons.FirstOrDefault(Function(b) b.Text = reply)
+        Dim name = dialog.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+        If name IsNot Nothing AndAlso reply.Contains("/") Then
+            name.Text = reply
+            press = dialog.AcceptButton
+        End If
+        Prompts.Add(dialog.Text & If(press Is Nothing, " (unexpected)", ""))
+        press = If(press, If(dialog.CancelButton, buttons.Last()))
+        ' Pressed after this tick, so that a prompt the press opens is answered too.
+        Answerer.Stop()
+        dialog.BeginInvoke(New Action(Sub()
+                                          Answerer.Start()
+                                          press.PerformClick()
+                                      End Sub))
     End Sub
 
     ''' <summary>Lets the program's timers and messages run for a while.</summary>
@@ -127,6 +137,15 @@ Public MustInherit Class MemoTest
         Return F.TabControl1.TabPages.Cast(Of TabPage).Select(Function(t) t.Text).ToArray()
     End Function
 
+    ''' <summary>Types keys into the program's window through the X server, as the user types.</summary>
+    Protected Sub Type(text As String)
+        Dim xdotool = Process.Start("xdotool", "search --onlyvisible --pid " & Process.GetCurrentProcess().Id & " --name ^ATta!$ windowfocus type " & text)
+        Do
+            Pump(100)
+        Loop Until xdotool.HasExited
+        Pump(300)
+    End Sub
+
     ''' <summary>The memo box of the selected tab.</summary>
     Protected Function Memo() As RichTextBox
         Return CType(F.TabControl1.SelectedTab.Controls(0), RichTextBox)
@@ -139,8 +158,6 @@ Public MustInherit Class MemoTest
             form.Dispose()
         Next
         Pump(100)
-        Environment.CurrentDirectory = Path.GetTempPath()
-        Directory.Delete(Folder, True)
         If failure IsNot Nothing Then Throw New Exception("A handler failed", failure)
     End Sub
 End Class
