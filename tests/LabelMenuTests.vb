@@ -60,7 +60,8 @@ Public Class LabelMenuTests
         F.MenuItemHozon.PerformClick()
         Assert.Equal("""draft"",""alpha"",", File.ReadAllText("yes.ahd"))
         Assert.Equal("2,", File.ReadAllText("yes.ahi"))
-        Assert.Equal(2, Prompts.Where(Function(p) p = "ATta! メモデータ保存").Count)
+        Dim oneExport = {"あった！ テキストファイル保存", "ATta! メモデータ保存", "ATta! メモデータ保存"}
+        Assert.Equal(oneExport.Concat(oneExport), Prompts)
     End Sub
 
     <Fact>

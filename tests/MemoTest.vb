@@ -11,21 +11,18 @@ Public MustInherit Class MemoTest
     Protected Const Pad As String = " 　   　 "
     ''' <summary>The header line of the To Do memo.</summary>
     Protected Const Todo As String = " あった！  <<To Do Memo>>　 　　    　 　"
-    ''' <summary>
-    ''' The test's working folder. The folders stay until the next run: Mono's file dialogs open in
-    ''' the last folder used and stop with a notice when it is gone.
-    ''' </summary>
-    Protected ReadOnly Folder As String = Path.Combine(Base, Path.GetRandomFileName())
-    Private Shared ReadOnly Base As String = Path.Combine(Path.GetTempPath(), "attamdi-tests")
+    Protected ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     ''' <summary>Titles of the prompts shown so far, in order.</summary>
     Protected ReadOnly Prompts As New List(Of String)
     Private ReadOnly answers As New Queue(Of String)
     Private WithEvents Answerer As New Timer With {.Interval = 50}
     Protected F As Form1
-    Private failure As Exception
+    Private failure As Exception, ended As Boolean
 
     Shared Sub New()
-        If Directory.Exists(Base) Then Directory.Delete(Base, True)
+        ' Mono's file dialogs fall back to the desktop folder when the last folder used is gone, and
+        ' stop with a notice when that is missing too.
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
     End Sub
 
     Sub New()
@@ -77,7 +74,7 @@ Public MustInherit Class MemoTest
 
     Private Sub Answerer_Tick(sender As Object, e As EventArgs) Handles Answerer.Tick
         Dim dialog = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal)
-        If dialog Is Nothing Then Return
+        If dialog Is Nothing Or ended Then Return
         Dim buttons = dialog.Controls.OfType(Of Button)(), reply = If(answers.Count > 0, answers.Dequeue(), "")
         Dim press As IButtonControl = buttons.FirstOrDefault(Function(b) b.Text = reply)
         Dim name = dialog.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
@@ -152,12 +149,15 @@ Public MustInherit Class MemoTest
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        ended = True
         Answerer.Stop()
         RemoveHandler Application.ThreadException, AddressOf Failed
         For Each form In Application.OpenForms.Cast(Of Form).ToArray()
             form.Dispose()
         Next
         Pump(100)
+        Environment.CurrentDirectory = Path.GetTempPath()
+        Directory.Delete(Folder, True)
         If failure IsNot Nothing Then Throw New Exception("A handler failed", failure)
     End Sub
 End Class
