@@ -143,6 +143,21 @@ Public MustInherit Class MemoTest
         Pump(300)
     End Sub
 
+    ''' <summary>Waits for the next print of the cups-pdf printer and returns its text, pages split by form feeds.</summary>
+    Protected Function Printed() As String
+        Dim since = Now, pdf As FileInfo = Nothing
+        Do While pdf Is Nothing AndAlso Now < since.AddSeconds(30)
+            Pump(200)
+            Dim folder As New DirectoryInfo(Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF"))
+            If folder.Exists Then pdf = folder.GetFiles("*.pdf").FirstOrDefault(Function(p) p.LastWriteTime >= since.AddSeconds(-2))
+        Loop
+        Assert.NotNull(pdf)
+        Threading.Thread.Sleep(500)
+        Dim text = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdf.FullName & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd()
+        pdf.Delete()
+        Return text
+    End Function
+
     ''' <summary>The memo box of the selected tab.</summary>
     Protected Function Memo() As RichTextBox
         Return CType(F.TabControl1.SelectedTab.Controls(0), RichTextBox)

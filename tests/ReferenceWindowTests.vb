@@ -30,4 +30,31 @@ Public Class ReferenceWindowTests
         Assert.Equal({"ATta! 上書き確認", "ATta! 参照画面 更新確認"}, Prompts)
         Assert.Equal(2, Stored().Length)
     End Sub
+
+    <Fact>
+    Sub ReferenceWindowButtonsAndMenuWork()
+        Store("alpha memo")
+        Start()
+        ListAndSelect(0)
+        Click(F.ButtonSanshou)
+        Pump()
+        Dim window = Application.OpenForms.OfType(Of Form2).Single()
+        window.RichTextBox1.Select(0, 5)
+        Click(window.ButtonCopy)
+        Assert.Equal("alpha", Clipboard.GetText())
+        window.RichTextBox1.Select(10, 0)
+        window.MenuItemPaste.PerformClick()
+        window.MenuItemJikan.PerformClick()
+        Assert.StartsWith("alpha memoalpha" & CStr(Today), window.RichTextBox1.Text)
+        Assert.True(window.ButtonKousin.Enabled)
+        window.MenuItemSelectAll.PerformClick()
+        Assert.Equal(window.RichTextBox1.TextLength, window.RichTextBox1.SelectionLength)
+        window.RichTextBox1.Select(0, 10)
+        Click(window.ButtonPrint)
+        Assert.Equal("alpha memo", Printed().Trim())
+        Raise(window.LabelHao, "Click", EventArgs.Empty)
+        Assert.True(window.TopMost And window.PictureBoxIndicator.Visible)
+        Click(window.ButtonUndo)
+        Assert.Equal(12, window.RichTextBox1.Font.SizeInPoints)
+    End Sub
 End Class
