@@ -1452,9 +1452,9 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Switches between 12 and 9 point, with 12 on the first press. Select all, copy and paste
-    ''' re-insert the text under the new font. The clipboard is then left empty, not restored, and
-    ''' the caret goes back to cl.
+    ''' Switches between 12 and 9 point, with 12 on the first press. The new font is then set on
+    ''' all of the text, and the caret goes back to cl. (Copy and paste went through RTF, which
+    ''' Mono's RichTextBox writes with each non-ASCII character turned into hex digits.)
     ''' </summary>
     Private Sub ButtonMojidaishou_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonMojidaishou.Click
         Dim rt As RichTextBox = CType(TabControl1.SelectedTab.Controls(0), RichTextBox)
@@ -1471,10 +1471,8 @@ Public Class Form1
         End If
         rt.SelectAll()
         If rt.SelectedText <> "" Then
-            rt.Copy()
-            rt.Paste()
+            rt.SelectionFont = rt.Font
         End If
-        Clipboard.SetDataObject("")
         rt.SelectionStart = cl
         rt.Focus()
     End Sub
@@ -1752,7 +1750,8 @@ Public Class Form1
         If kekka = DialogResult.Cancel Then
             Exit Sub
         End If
-        rt.SaveFile(SaveFileDialog2.FileName, RichTextBoxStreamType.PlainText)
+        ' Written in the system's code page, as LoadFile reads it. (Mono's SaveFile writes ASCII only.)
+        IO.File.WriteAllText(SaveFileDialog2.FileName, rt.Text, System.Text.Encoding.Default)
     End Sub
 
     Private Sub MenuItemTextHozon_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemTextHozon.Click

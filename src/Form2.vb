@@ -285,9 +285,10 @@ Public Class Form2
     End Sub
 
     ''' <summary>
-    ''' Toggles between 12 and 9 point, with its own switch separate from LabelHao's. All text is
-    ''' cut and pasted back so the new font reaches every run. The clipboard is overwritten, and the
-    ''' caret is put back to its old position afterwards.
+    ''' Toggles between 12 and 9 point, with its own switch separate from LabelHao's. The new font
+    ''' is set on all text so it reaches every run (not through copy and paste, whose RTF Mono
+    ''' writes with each non-ASCII character turned into hex digits), and the caret is put back to
+    ''' its old position afterwards.
     ''' </summary>
     Private Sub ButtonUndo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonUndo.Click
         Dim targetfont As New Font("ＭＳ ゴシック", 9)
@@ -303,8 +304,7 @@ Public Class Form2
             ffsw = False
         End If
         RichTextBox1.SelectAll()
-        RichTextBox1.Copy()
-        RichTextBox1.Paste()
+        RichTextBox1.SelectionFont = RichTextBox1.Font
         RichTextBox1.SelectionStart = savepoint
         RichTextBox1.Focus()
     End Sub

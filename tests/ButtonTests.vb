@@ -63,11 +63,12 @@ Public Class ButtonTests
     Sub FontSizeTogglesBetween12And9()
         Store("alpha")
         Start()
-        Memo().Text = "text"
+        Memo().Text = "大きな　文字"
         Click(F.ButtonMojidaishou)
         Assert.Equal(12, Memo().Font.SizeInPoints)
         Click(F.ButtonMojidaishou)
         Assert.Equal(9, Memo().Font.SizeInPoints)
+        Assert.Equal("大きな　文字", Memo().Text)
     End Sub
 
     <Fact>

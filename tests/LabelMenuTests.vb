@@ -8,11 +8,11 @@ Public Class LabelMenuTests
         Start()
         Answer("OK")
         F.MenuItemTextHozon.PerformClick()
-        Memo().Text = "saved text"
+        Memo().Text = "保存する text"
         Answer(Path.Combine(Folder, "out.txt"))
         F.MenuItemTextHozon.PerformClick()
         Assert.Equal({"ATta! テキストファイル保存 メモデータなし", "Save As"}, Prompts)
-        Assert.Equal("saved text", File.ReadAllText("out.txt"))
+        Assert.Equal("保存する text", File.ReadAllText("out.txt"))
     End Sub
 
     <Fact>

@@ -54,7 +54,9 @@ Public Class ReferenceWindowTests
         Assert.Equal("alpha memo", Printed().Trim())
         Raise(window.LabelHao, "Click", EventArgs.Empty)
         Assert.True(window.TopMost And window.PictureBoxIndicator.Visible)
+        Dim before = window.RichTextBox1.Text
         Click(window.ButtonUndo)
         Assert.Equal(12, window.RichTextBox1.Font.SizeInPoints)
+        Assert.Equal(before, window.RichTextBox1.Text)
     End Sub
 End Class
