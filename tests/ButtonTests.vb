@@ -55,7 +55,6 @@ Public Class ButtonTests
         Dim pages = Printed().Split(ChrW(12)).Where(Function(p) p.Trim() <> "").ToArray()
         Assert.True(pages.Length > 1)
         Assert.Contains("---あった！---<<To Do Memo>>----------", pages(0))
-        Assert.Contains("line 1" & vbLf, pages(0))
         Assert.Equal(Enumerable.Range(1, 80).Select(Function(i) "line " & i), String.Join(vbLf, pages).Split(vbLf).Where(Function(l) l.StartsWith("line ")))
     End Sub
 

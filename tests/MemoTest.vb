@@ -54,13 +54,12 @@ Public MustInherit Class MemoTest
     End Function
 
     ''' <summary>Creates and shows Form1 as the program does, answering the prompts given.</summary>
-    Protected Function Start(ParamArray buttons() As String) As Form1
+    Protected Sub Start(ParamArray buttons() As String)
         Answer(buttons)
         F = New Form1
         F.Show()
         Pump()
-        Return F
-    End Function
+    End Sub
 
     ''' <summary>
     ''' Queues answers for the next prompts: a button caption (Yes, No, Cancel, OK) for a message

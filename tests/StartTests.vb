@@ -2,23 +2,25 @@
 Public Class StartTests
     Inherits MemoTest
 
-    <Fact>
-    Sub FirstStartWritesTheIntroMemo()
-        Start("OK")
-        Assert.Equal({"ATta! 初回起動"}, Prompts)
+    ''' <summary>What both rebuilds leave: their one message, the intro memo alone, its count shown.</summary>
+    Private Sub AssertRebuilt(message As String)
+        Assert.Equal({message}, Prompts)
         Assert.StartsWith("「あった！」　簡単な説明", Stored().Single())
         Assert.Equal("1,", Count())
         Assert.Equal("登録件数 1 件", F.StatusBarKensuu.Text)
     End Sub
 
     <Fact>
+    Sub FirstStartWritesTheIntroMemo()
+        Start("OK")
+        AssertRebuilt("ATta! 初回起動")
+    End Sub
+
+    <Fact>
     Sub EmptyDataFileIsRebuilt()
         File.WriteAllText("memodata.had", "")
         Start("OK")
-        Assert.Equal({"ATta! 登録メモ０件"}, Prompts)
-        Assert.StartsWith("「あった！」　簡単な説明", Stored().Single())
-        Assert.Equal("1,", Count())
-        Assert.Equal("登録件数 1 件", F.StatusBarKensuu.Text)
+        AssertRebuilt("ATta! 登録メモ０件")
     End Sub
 
     <Fact>
