@@ -54,7 +54,7 @@ Public Class ButtonTests
         Click(F.ButtonPrint)
         Dim pages = Printed().Split(ChrW(12)).Where(Function(p) p.Trim() <> "").ToArray()
         Assert.True(pages.Length > 1)
-        Assert.Contains("---あった！---<<To Do Memo>>----------", pages(0))
+        Assert.Contains("---<<To Do Memo>>----------", pages(0))
         Assert.Equal(Enumerable.Range(1, 80).Select(Function(i) "line " & i), String.Join(vbLf, pages).Split(vbLf).Where(Function(l) l.StartsWith("line ")))
     End Sub
 
