@@ -161,6 +161,22 @@ Public Class MainWindowTests
         Assert.Equal({Todo & vbCrLf & "buy milk" & Pad, "alpha"}, Stored())
     End Sub
 
+    <Fact>
+    Sub ClearAllOffersSavesAndLeavesOneEmptyTab()
+        Store("alpha", "beta")
+        Start()
+        ListAndSelect(0, 1)
+        Click(F.ButtonSentaku)
+        Memo().Focus()
+        Memo().AppendText(" changed")
+        Answer("Yes", "Yes")
+        F.MenuItemAllClear.PerformClick()
+        Assert.Equal({"ATta! データ更新の確認", "ATta! 上書き確認"}, Prompts)
+        Assert.Equal({""}, Tabs())
+        Assert.Equal("", Memo().Text)
+        Assert.Equal({"beta changed" & Pad, "alpha"}, Stored())
+    End Sub
+
     ' The rules the jobs rest on.
 
     <Fact>
