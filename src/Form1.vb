@@ -806,7 +806,10 @@ Public Class Form1
             dat2(i - 1) = f1memo(i)
         Next i
         f1memo = dat2 'dat2の内容をf1memoに返す
-        TabControl1.TabPages.Remove(TabControl1.SelectedTab)
+        ' The tab before it is selected first. (Mono's TabControl fails to remove the selected last
+        ' tab while the focus is inside it, and leaves the next tab unshown after a middle one.)
+        TabControl1.SelectedIndex = st - 1
+        TabControl1.TabPages.Remove(TabControl1.TabPages(st))
         rt = CType(TabControl1.SelectedTab.Controls(0), RichTextBox)
         cn = cn - 1
     End Sub
@@ -887,7 +890,8 @@ Public Class Form1
                 dat2(j - 1) = f1memo(j)
             Next j
             f1memo = dat2
-            TabControl1.TabPages.Remove(TabControl1.SelectedTab)
+            TabControl1.SelectedIndex = q - 1
+            TabControl1.TabPages.Remove(TabControl1.TabPages(q))
             cn = cn - 1
         End If
         StatusBarKensuu.Text = "登録件数" + " " + CStr(n) + " " + "件"

@@ -113,16 +113,18 @@ Public Class MainWindowTests
     Sub DeleteRemovesTheOpenedMemoOrOffersTheList()
         Store("alpha", "beta")
         Start()
-        ListAndSelect(1)
+        ListAndSelect(0, 1)
         Click(F.ButtonSentaku)
+        F.TabControl1.SelectedIndex = 1
         Click(F.ButtonDelete, "No")
         Assert.True(F.ListBox2.Visible)
         Click(F.ButtonCancel)
         Click(F.ButtonDelete, "Yes")
         Assert.Equal({"ATta! メモデータ削除", "ATta! メモデータ削除"}, Prompts)
-        Assert.Equal({"alpha"}, Stored())
+        Assert.Equal({"beta"}, Stored())
         Assert.Equal("1,", Count())
-        Assert.Equal({""}, Tabs())
+        Assert.Equal({"", "beta"}, Tabs())
+        Assert.True(Memo().Visible)
         Assert.Equal("登録件数 1 件", F.StatusBarKensuu.Text)
     End Sub
 
@@ -224,7 +226,7 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Sub ClosingATabKeepsTheOtherTabsSources()
+    Sub ClosingATabShowsTheSelectedOneAndKeepsTheOtherTabsSources()
         Store("alpha", "beta", "gamma")
         Start()
         ListAndSelect(0, 1, 2)
@@ -233,11 +235,30 @@ Public Class MainWindowTests
         Memo().Text = ""
         Click(F.ButtonClear)
         Assert.Equal({"", "alpha", "gamma"}, Tabs())
+        Memo().Focus()
+        Type("new")
+        Click(F.ButtonKousin, "Yes")
         F.TabControl1.SelectedIndex = 2
         Memo().AppendText(" two")
         Click(F.ButtonKousin, "Yes")
-        Assert.Equal({"ATta! 上書き確認"}, Prompts)
-        Assert.Equal({"gamma two" & Pad, "alpha", "beta"}, Stored())
+        Assert.Equal({"ATta! 上書き確認", "ATta! 上書き確認"}, Prompts)
+        Assert.Equal({"gamma two" & Pad, "newalpha" & Pad, "beta"}, Stored())
+    End Sub
+
+    <Fact>
+    Sub DoubleClickOnTheTabsClosesTheLastTab()
+        Store("alpha", "beta")
+        Start()
+        ListAndSelect(0, 1)
+        Click(F.ButtonSentaku)
+        ' Each click on the tabs puts the focus into the memo before the double-click clears.
+        For i = 1 To 2
+            Raise(F.TabControl1, "Click", EventArgs.Empty)
+            Raise(F.TabControl1, "DoubleClick", EventArgs.Empty)
+        Next
+        Assert.Equal({"", "alpha"}, Tabs())
+        Assert.True(Memo().Visible)
+        Assert.Equal("alpha", Memo().Text)
     End Sub
 
     <Fact>
