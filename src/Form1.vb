@@ -1116,12 +1116,12 @@ Public Class Form1
         Dim rt As RichTextBox = CType(TabControl1.SelectedTab.Controls(0), RichTextBox)
         If basho = 1 Then
             ' An empty clipboard leaves the memo's selection untouched.
-            If Clipboard.GetDataObject.GetData(DataFormats.Text) <> "" Then
-                rt.SelectedText = CStr(Clipboard.GetDataObject.GetData(DataFormats.Text))
+            If Clipboard.GetText() <> "" Then
+                rt.SelectedText = Clipboard.GetText()
             End If
             rt.Focus()
         Else
-            TextBox1.SelectedText = CStr(Clipboard.GetDataObject.GetData(DataFormats.Text))
+            TextBox1.SelectedText = Clipboard.GetText()
             TextBox1.Focus()
         End If
     End Sub

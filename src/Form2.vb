@@ -279,8 +279,7 @@ Public Class Form2
 
     Private Sub ButtonPaste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonPaste.Click
 
-        Dim idx As IDataObject = Clipboard.GetDataObject
-        RichTextBox1.SelectedText = idx.GetData(DataFormats.Text)
+        RichTextBox1.SelectedText = Clipboard.GetText()
         RichTextBox1.Focus()
     End Sub
 
@@ -361,8 +360,7 @@ Public Class Form2
     End Sub
 
     Private Sub MenuItemPaste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemPaste.Click
-        Dim idx As IDataObject = Clipboard.GetDataObject
-        RichTextBox1.SelectedText = idx.GetData(DataFormats.Text)
+        RichTextBox1.SelectedText = Clipboard.GetText()
         RichTextBox1.Focus()
     End Sub
 

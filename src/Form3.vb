@@ -167,10 +167,10 @@ Public Class Form3
         Dim rch As RichTextBox
         rch = F1.TabControl1.SelectedTab.Controls(0)
         If F1.basho = 1 Then
-            rch.SelectedText = Clipboard.GetDataObject.GetData(DataFormats.Text)
+            rch.SelectedText = Clipboard.GetText()
             rch.Focus()
         Else
-            F1.TextBox1.SelectedText = Clipboard.GetDataObject.GetData(DataFormats.Text)
+            F1.TextBox1.SelectedText = Clipboard.GetText()
             F1.TextBox1.Focus()
         End If
     End Sub

@@ -6,15 +6,15 @@ Public Class ButtonTests
     Sub CopyAndPasteUseTheBoxEnteredLast()
         Store("alpha")
         Start()
-        Memo().Text = "hello world"
+        Memo().Text = "こんにちは world"
         Memo().Focus()
         Memo().Select(0, 5)
         Click(F.ButtonCopy)
-        Assert.Equal("hello", Clipboard.GetText())
+        Assert.Equal("こんにちは", Clipboard.GetText())
         F.TextBox1.Focus()
         Click(F.ButtonPaste)
-        Assert.Equal("hello", F.TextBox1.Text)
-        Assert.Equal("hello world", Memo().Text)
+        Assert.Equal("こんにちは", F.TextBox1.Text)
+        Assert.Equal("こんにちは world", Memo().Text)
     End Sub
 
     <Fact>
