@@ -22,6 +22,11 @@ Public Class Form1
     Public kousinint As Boolean = False, kousintxt As String, deldat As String
     Dim todoselect As Integer
     ''' <summary>
+    ''' kensakutxt is the last search text that had hits, or "" after listing all. A search with no
+    ''' hits lists again what it finds in the entries stored now.
+    ''' </summary>
+    Dim kensakutxt As String = ""
+    ''' <summary>
     ''' basho is 1 after the tab area was entered and 2 after the search box was entered. Start is
     ''' the position where the next page search begins.
     ''' </summary>
@@ -342,9 +347,8 @@ Public Class Form1
     ''' listed. Filter compares binary here, so the search is case-sensitive.
     ''' </summary>
     Private Sub ButtonKensaku_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonKensaku.Click
-        ' arr keeps the last non-empty result, so a search with no hits can fall back to it.
-        Static arr() As String
         If TextBox1.Text = "" Then
+            kensakutxt = ""
             dat2 = dat
             ListBox1.Items.Clear()
             ListBox1.Items.AddRange(dat)
@@ -352,13 +356,14 @@ Public Class Form1
             ListBox1.SelectedIndex = 0
         Else
             dat2 = dat
-            If arr Is Nothing Then arr = dat2
             dat2 = Filter(dat2, TextBox1.Text, True)
             If dat2.Length = 0 Then
                 MsgBox("検索結果はありません！ひとつ前の検索結果に戻ります。", MsgBoxStyle.OKOnly, "ATta! 検索結果なし")
-                dat2 = arr
+                If kensakutxt <> "" Then dat2 = Filter(dat, kensakutxt, True)
+                ' After listing all, or when that text finds nothing now, every entry is listed.
+                If dat2.Length = 0 Then dat2 = dat
             Else
-                arr = dat2
+                kensakutxt = TextBox1.Text
             End If
             ListBox1.Items.Clear()
             ListBox1.Items.AddRange(dat2)
@@ -387,6 +392,7 @@ Public Class Form1
     End Sub
 
     Sub itiran()
+        kensakutxt = ""
         dat2 = dat
         ListBox1.Items.Clear()
         ListBox1.Items.AddRange(dat)
@@ -532,7 +538,7 @@ Public Class Form1
         ' Mono's Find returns the position without selecting the text.
         If Start <> -1 Then rt.Select(Start, strr.Length)
         rt.Focus()
-        Start = Start + strr.Length()
+        If Start = -1 Then Start = 0 Else Start = Start + strr.Length()
     End Sub
 
     Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
@@ -1581,8 +1587,7 @@ Public Class Form1
         End If
         rt = CType(TabControl1.SelectedTab.Controls(0), RichTextBox)
         SaveFileDialog1.Filter = "あった！保存メモデータ(*.ahd)|*.ahd"
-        SaveFileDialog1.ShowDialog()
-        If SaveFileDialog1.FileName = "" Then
+        If SaveFileDialog1.ShowDialog() = DialogResult.Cancel Then
             Exit Sub
         End If
         Dim s As String = SaveFileDialog1.FileName
@@ -1648,8 +1653,7 @@ Public Class Form1
         Dim st2 As Integer, sw3 As Integer
         rt = CType(TabControl1.SelectedTab.Controls(0), RichTextBox)
         OpenFileDialog1.Filter = "あった！保存メモデータ(*.ahd)|*.ahd|あった！メインデータ(memodata.had)|memodata.had"
-        OpenFileDialog1.ShowDialog()
-        If OpenFileDialog1.FileName = "" Then
+        If OpenFileDialog1.ShowDialog() = DialogResult.Cancel Then
             Exit Sub
         End If
         Dim oda As String = OpenFileDialog1.FileName

@@ -42,6 +42,10 @@ Public Class LabelMenuTests
         F.MenuItemHozon.PerformClick()
         Assert.Equal("""alpha"",""beta"",", File.ReadAllText("out.ahd"))
         Assert.Equal("2,", File.ReadAllText("out.ahi"))
+        F.TabControl1.TabPages(1).Controls(0).Text = "changed"
+        Answer("Cancel")
+        F.MenuItemHozon.PerformClick()
+        Assert.Equal("""alpha"",""beta"",", File.ReadAllText("out.ahd"))
     End Sub
 
     <Fact>
@@ -76,10 +80,13 @@ Public Class LabelMenuTests
         Assert.Equal({"first" & Pad, "say ""hi""" & Pad, "last" & Pad}, F.dat.Take(3))
         Assert.Equal({"first" & Pad, "say 好　H a　 ohi好　H a　 o" & Pad, "last" & Pad, "own"}, Stored())
         Assert.Equal("4,", Count())
+        Answer("Cancel")
+        F.MenuItemTougou.PerformClick()
+        Assert.Equal("4,", Count())
         File.Delete("in.ahi")
         Answer(Path.Combine(Folder, "in.ahd"), "OK")
         F.MenuItemTougou.PerformClick()
-        Assert.Equal("ATta! メモデータ統合 不可能", Prompts(3))
+        Assert.Equal("ATta! メモデータ統合 不可能", Prompts(4))
         Assert.Equal(4, Stored().Length)
     End Sub
 

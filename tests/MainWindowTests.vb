@@ -91,6 +91,12 @@ Public Class MainWindowTests
             hits.Add(Memo().SelectionStart)
         Next
         Assert.Equal({1, 5, 1}, hits)
+        ' After a page search without a hit, the next one starts from the top.
+        F.TextBox1.Text = "zzz"
+        Click(F.ButtonKensaku2)
+        F.TextBox1.Text = "bc"
+        Click(F.ButtonKensaku2)
+        Assert.Equal(1, Memo().SelectionStart)
     End Sub
 
     <Fact>
@@ -180,6 +186,26 @@ Public Class MainWindowTests
     End Sub
 
     ' The rules the jobs rest on.
+
+    <Fact>
+    Sub SearchWithoutHitListsThePreviousResultAsStoredNow()
+        Store("apple pie", "banana", "apple juice")
+        Start()
+        F.TextBox1.Focus()
+        F.TextBox1.Text = "apple"
+        Click(F.ButtonKensaku)
+        Click(F.ButtonSentaku)
+        Memo().AppendText(" with cream")
+        Click(F.ButtonKousin, "Yes")
+        F.TextBox1.Focus()
+        F.TextBox1.Text = "zzz"
+        Click(F.ButtonKensaku, "OK")
+        Assert.Equal({"apple pie with cream" & Pad, "apple juice"}, Listed())
+        ListAndSelect()
+        F.TextBox1.Text = "zzz"
+        Click(F.ButtonKensaku, "OK")
+        Assert.Equal({"apple pie with cream" & Pad, "banana", "apple juice"}, Listed())
+    End Sub
 
     <Fact>
     Sub OverwriteWithAnAmbiguousSourceAddsANewEntry()
