@@ -83,6 +83,9 @@ Public Class Form2
         Dim tfg As Boolean = True
 
         If e.Data.GetDataPresent(DataFormats.Text) Then
+            ' The drop point becomes the insertion point. (Mono's RichTextBox does not move its caret
+            ' during a drag.)
+            RichTextBox1.Select(RichTextBox1.GetCharIndexFromPosition(RichTextBox1.PointToClient(New Point(e.X, e.Y))), 0)
             ' cfsw is True when the drag started over this form. Otherwise a drop whose text
             ' equals the selection taken at the last press is refused.
             If cfsw = tfg Then
@@ -123,6 +126,14 @@ Public Class Form2
         End If
         cn += 1
 
+        ' Mono's RichTextBox collapses the selection on a press before this runs. The range recorded
+        ' in MouseMove is put back before the drag starts.
+        Dim buli As Boolean = True
+        If ddsw = buli Then
+            RichTextBox1.SelectionStart = ss
+            RichTextBox1.SelectionLength = sl
+        End If
+
         ' Selection at press time, kept for DragDrop so the text cannot be dropped onto itself.
         ss = RichTextBox1.SelectionStart
         sl = RichTextBox1.SelectionLength
@@ -155,6 +166,22 @@ Public Class Form2
     Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer2.Tick
         cn = 0
         Timer2.Enabled = False
+    End Sub
+    ''' <summary>
+    ''' Over the selected text, ss and sl remember its range for MouseDown. Only there, where a drop
+    ''' does nothing, does a press start a drag, so a plain click elsewhere copies nothing.
+    ''' </summary>
+    Private Sub RichTextBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RichTextBox1.MouseMove
+        Dim i As Integer = RichTextBox1.GetCharIndexFromPosition(e.Location)
+        If RichTextBox1.SelectionLength > 0 And i > RichTextBox1.SelectionStart And i <= RichTextBox1.SelectionStart + RichTextBox1.SelectionLength Then
+            RichTextBox1.Cursor = System.Windows.Forms.Cursors.Arrow
+            ddsw = True
+            ss = RichTextBox1.SelectionStart
+            sl = RichTextBox1.SelectionLength
+        Else
+            RichTextBox1.Cursor = System.Windows.Forms.Cursors.IBeam
+            ddsw = False
+        End If
     End Sub
     Private Sub RichTextBox1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RichTextBox1.MouseUp
         If RichTextBox1.SelectionLength > 0 Then

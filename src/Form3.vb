@@ -27,6 +27,9 @@ Public Class Form3
         Dim sy As Boolean
         sy = True
         If e.Data.GetDataPresent(DataFormats.Text) Then
+            ' The drop point becomes the insertion point. (Mono's RichTextBox does not move its caret
+            ' during a drag.)
+            RichTextBox1.Select(RichTextBox1.GetCharIndexFromPosition(RichTextBox1.PointToClient(New Point(e.X, e.Y))), 0)
             If cfsw = sy Then
                 ' Inserts only when the drop point is outside the text selected at mouse-down.
                 ' With ss=10 and sl=5, positions 11 to 15 are ignored; 10 and 16 accept the drop.
@@ -91,6 +94,13 @@ Public Class Form3
             dcsw = True
         End If
         cn = cn + 1
+        ' Mono's RichTextBox collapses the selection on a press before this runs. The range recorded
+        ' in MouseMove is put back before the drag starts.
+        Dim buli As Boolean = True
+        If ddsw = buli Then
+            RichTextBox1.SelectionStart = ss
+            RichTextBox1.SelectionLength = sl
+        End If
         ' Captured before DoDragDrop, which returns only when the drag ends.
         ss = RichTextBox1.SelectionStart
         sl = RichTextBox1.SelectionLength
@@ -118,6 +128,23 @@ Public Class Form3
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         cn = 0
         Timer1.Enabled = False
+    End Sub
+
+    ''' <summary>
+    ''' Over the selected text, ss and sl remember its range for MouseDown. Only there, where a drop
+    ''' does nothing, does a press start a drag, so a plain click elsewhere copies nothing.
+    ''' </summary>
+    Private Sub RichTextBox1_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RichTextBox1.MouseMove
+        Dim i As Integer = RichTextBox1.GetCharIndexFromPosition(e.Location)
+        If RichTextBox1.SelectionLength > 0 And i > RichTextBox1.SelectionStart And i <= RichTextBox1.SelectionStart + RichTextBox1.SelectionLength Then
+            RichTextBox1.Cursor = Cursors.Arrow
+            ddsw = True
+            ss = RichTextBox1.SelectionStart
+            sl = RichTextBox1.SelectionLength
+        Else
+            RichTextBox1.Cursor = Cursors.IBeam
+            ddsw = False
+        End If
     End Sub
 
     Private Sub RichTextBox1_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RichTextBox1.MouseUp

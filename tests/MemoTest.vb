@@ -123,6 +123,23 @@ Public MustInherit Class MemoTest
         GetType(Control).GetMethod("On" & name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, {e})
     End Sub
 
+    ''' <summary>Dropped data, with the drop point at character position at of box when one is given.</summary>
+    Protected Shared Function Drop(format As String, data As Object, Optional box As RichTextBox = Nothing, Optional at As Integer = 0) As DragEventArgs
+        Dim p = If(box Is Nothing, Drawing.Point.Empty, box.PointToScreen(box.GetPositionFromCharIndex(at)))
+        Return New DragEventArgs(New DataObject(format, data), 0, p.X, p.Y, DragDropEffects.Copy, DragDropEffects.Copy)
+    End Function
+
+    ''' <summary>
+    ''' Moves the pointer over character position at of box and presses there, with the selection
+    ''' collapsed first as Mono's press does (the right button, so that no drag loop waits for a release).
+    ''' </summary>
+    Protected Sub PressOver(box As RichTextBox, at As Integer)
+        Dim p = box.GetPositionFromCharIndex(at)
+        Raise(box, "MouseMove", New MouseEventArgs(MouseButtons.None, 0, p.X, p.Y, 0))
+        box.Select(at, 0)
+        Raise(box, "MouseDown", New MouseEventArgs(MouseButtons.Right, 1, p.X, p.Y, 0))
+    End Sub
+
     ''' <summary>The texts of the list shown by 検索 or 絞込み.</summary>
     Protected Function Listed() As String()
         Return F.ListBox1.Items.Cast(Of String).ToArray()

@@ -44,17 +44,13 @@ Public Class PaneTests
         Assert.Equal("あった！ To Do Memo", F.TabControl1.SelectedTab.Text)
     End Sub
 
-    Private Shared Function Drop(format As String, data As Object) As DragEventArgs
-        Return New DragEventArgs(New DataObject(format, data), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
-    End Function
-
     <Fact>
     Sub DroppedTextAndTextFilesLand()
         Store("alpha")
         Start()
         Memo().Text = "ab"
-        Memo().Select(1, 0)
-        Raise(Memo(), "DragDrop", Drop(DataFormats.Text, "XY"))
+        Memo().Select(2, 0)
+        Raise(Memo(), "DragDrop", Drop(DataFormats.Text, "XY", Memo(), 1))
         Assert.Equal("aXYb", Memo().Text)
         Raise(F.TextBox1, "DragDrop", Drop(DataFormats.Text, "find"))
         Assert.Equal("find", F.TextBox1.Text)
@@ -64,5 +60,21 @@ Public Class PaneTests
         Assert.Equal({"ATta! テキストファイル読込み メモデータ更新"}, Prompts)
         Assert.Equal({"aXYb" & Pad, "alpha"}, Stored())
         Assert.Equal("dropped file", Memo().Text)
+    End Sub
+
+    <Fact>
+    Sub APressOverTheSelectionKeepsItForTheDragAndADropInsideItDoesNothing()
+        Store("alpha")
+        Start()
+        Memo().Text = "one two"
+        Memo().Select(4, 3)
+        PressOver(Memo(), 6)
+        Assert.Equal("two", Memo().SelectedText)
+        Raise(Memo(), "DragDrop", Drop(DataFormats.Text, "XY", Memo(), 6))
+        Assert.Equal("one two", Memo().Text)
+        ' Away from the selection, a press keeps nothing for a drag.
+        Memo().Select(4, 3)
+        PressOver(Memo(), 1)
+        Assert.Equal("", Memo().SelectedText)
     End Sub
 End Class

@@ -59,4 +59,21 @@ Public Class ReferenceWindowTests
         Assert.Equal(12, window.RichTextBox1.Font.SizeInPoints)
         Assert.Equal(before, window.RichTextBox1.Text)
     End Sub
+
+    <Fact>
+    Sub ReferenceWindowDragsItsSelectionAndTakesDropsWhereDropped()
+        Store("one two")
+        Start()
+        ListAndSelect(0)
+        Click(F.ButtonSanshou)
+        Pump()
+        Dim box = Application.OpenForms.OfType(Of Form2).Single().RichTextBox1
+        box.Select(4, 3)
+        PressOver(box, 6)
+        Assert.Equal("two", box.SelectedText)
+        Raise(box, "DragDrop", Drop(DataFormats.Text, "XY", box, 6))
+        Assert.Equal("one two", box.Text)
+        Raise(box, "DragDrop", Drop(DataFormats.Text, "XY", box, 3))
+        Assert.Equal("oneXY two", box.Text)
+    End Sub
 End Class
