@@ -736,9 +736,14 @@ Public Class Form1
                                 Case MsgBoxResult.Yes
                                     kousintxt = rt.Text
                                     ' deldat is the text the tab was opened with, which lets
-                                    ' uwagaki find the entry to replace.
+                                    ' uwagaki find the entry to replace. A tab with no stored
+                                    ' original is saved as a new entry.
                                     deldat = str
-                                    uwagaki()
+                                    If str = "" Then
+                                        kousin()
+                                    Else
+                                        uwagaki()
+                                    End If
                                     rt.Text = ""
                                     f1memo(cd) = ""
                                     rt.Focus()
@@ -1822,12 +1827,12 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' A new ToolTip is created on each mouse enter. It appears after 100 ms and hides after 5000
-    ''' ms.
+    ''' One ToolTip is created on the first mouse enter and set up again on each. It appears after
+    ''' 100 ms and hides after 5000 ms.
     ''' </summary>
     Private Sub CreateMyToolTip()
         ' Create the ToolTip and associate with the Form container.
-        Dim toolTip1 As New ToolTip(Me.components)
+        Static toolTip1 As New ToolTip(Me.components)
 
         ' Set up the delays for the ToolTip.
         toolTip1.AutoPopDelay = 5000

@@ -269,14 +269,17 @@ Public Class Form2
     Private Sub ButtonKousin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonKousin.Click
 
         f2kousin()
-        ButtonKousin.Enabled = False
+        ButtonKousin.Enabled = kousin
     End Sub
     Public Sub f2kousin()
         Dim sd As Boolean = True
 
-        If InStr(RichTextBox1.Text, "1111") Then
+        If InStr(RichTextBox1.Text, """") Then
             MsgBox("このメモデータには半角の "" が含まれているためこのままでは保存できません！" & vbCrLf & _
                 "右クリックメニューから処理を選択して下さい。", MsgBoxStyle.OkOnly, "ATta! 更新エラー")
+            ' Nothing was saved: the edit stays pending, so 更新 and the prompt on closing still offer it.
+            RichTextBox1.Focus()
+            Exit Sub
         Else
             If Me.Text = " あった！  <<To Do Memo>>" Then
                 ' To Do memos are sent with a header line, and the body goes through F1.mojiokikae

@@ -110,9 +110,13 @@ Public Class MainWindowTests
         Assert.Equal({"ATta! クリア 更新確認"}, Prompts)
         Assert.Equal({"", ""}, Tabs())
         Assert.Equal("", Memo().Text)
+        ' The emptied tab has no stored original: text typed there is added, and alpha stays.
+        Memo().AppendText("new")
+        Click(F.ButtonClear, "Yes")
+        Assert.Equal({"ATta! クリア 更新確認", "ATta! クリア 更新確認"}, Prompts)
+        Assert.Equal({"new" & Pad, "alpha"}, Stored())
         Click(F.ButtonClear)
         Assert.Equal({""}, Tabs())
-        Assert.Equal({"alpha"}, Stored())
     End Sub
 
     <Fact>

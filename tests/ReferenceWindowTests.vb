@@ -14,20 +14,24 @@ Public Class ReferenceWindowTests
         Assert.Equal("beta memo that is longer than the title", window.RichTextBox1.Text)
         Assert.False(window.ButtonKousin.Enabled)
 
-        window.RichTextBox1.AppendText(" now")
+        window.RichTextBox1.AppendText(" now 1111")
         Assert.True(window.ButtonKousin.Enabled)
         Click(window.ButtonKousin, "Yes")
         Pump()
         Assert.Equal({"ATta! 上書き確認"}, Prompts)
-        Assert.Equal({"beta memo that is longer than the title now" & Pad, "alpha memo"}, Stored())
+        Assert.Equal({"beta memo that is longer than the title now 1111" & Pad, "alpha memo"}, Stored())
         Assert.Equal(0, F.sanshouint)
 
-        window.RichTextBox1.AppendText("!")
+        ' A half-width quote is refused, and the edit stays pending for 更新 and for closing.
+        window.RichTextBox1.AppendText("""")
+        Click(window.ButtonKousin, "OK")
+        Pump()
         Assert.Equal(1, F.sanshouint)
+        Assert.True(window.ButtonKousin.Enabled)
         Answer("No")
         window.Close()
         Pump()
-        Assert.Equal({"ATta! 上書き確認", "ATta! 参照画面 更新確認"}, Prompts)
+        Assert.Equal({"ATta! 上書き確認", "ATta! 更新エラー", "ATta! 参照画面 更新確認"}, Prompts)
         Assert.Equal(2, Stored().Length)
     End Sub
 
