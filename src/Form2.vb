@@ -290,7 +290,12 @@ Public Class Form2
             Else
                 F1.kousintxt = RichTextBox1.Text
                 F1.deldat = deldat
-                F1.uwagaki()
+                ' After an empty memo was saved there is no original to find: the text is added.
+                If deldat = "" Then
+                    F1.kousin()
+                Else
+                    F1.uwagaki()
+                End If
             End If
             ' The saved text becomes the new baseline for the change check in TextChanged.
             deldat = RichTextBox1.Text
@@ -355,7 +360,11 @@ Public Class Form2
             If mmg = MsgBoxResult.Yes Then
                 F1.kousintxt = RichTextBox1.Text
                 F1.deldat = deldat
-                F1.uwagaki()
+                If deldat = "" Then
+                    F1.kousin()
+                Else
+                    F1.uwagaki()
+                End If
             End If
         End If
     End Sub

@@ -36,6 +36,25 @@ Public Class ReferenceWindowTests
     End Sub
 
     <Fact>
+    Sub TextTypedAfterSavingAnEmptyMemoIsAddedAsANewEntry()
+        Store("alpha memo", "beta")
+        Start()
+        ListAndSelect(0)
+        Click(F.ButtonSanshou)
+        Pump()
+        Dim window = Application.OpenForms.OfType(Of Form2).Single()
+        window.RichTextBox1.Text = ""
+        Click(window.ButtonKousin, "Yes")
+        Pump()
+        Assert.Equal({Pad, "beta"}, Stored())
+        window.RichTextBox1.AppendText("new")
+        Click(window.ButtonKousin)
+        Pump()
+        Assert.Equal({"ATta! 上書き確認"}, Prompts)
+        Assert.Equal({"new" & Pad, Pad, "beta"}, Stored())
+    End Sub
+
+    <Fact>
     Sub ReferenceWindowButtonsAndMenuWork()
         Store("alpha memo 参照")
         Start()
