@@ -248,6 +248,11 @@ Public Class Form1
     ''' </summary>
     Sub uwagaki()
         Dim res As MsgBoxResult
+        ' A text with no stored original (a cleared tab, or a saved empty memo) is added as a new entry.
+        If deldat = "" Then
+            kousin()
+            Exit Sub
+        End If
         res = MsgBox("既存のメモデータに上書きしますか" + vbCrLf + "【いいえ】で新規に別名保存します", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "ATta! 上書き確認")
         If res = MsgBoxResult.Yes Then
             ' Filter keeps every entry that does not contain deldat anywhere in it. UBound
@@ -736,14 +741,9 @@ Public Class Form1
                                 Case MsgBoxResult.Yes
                                     kousintxt = rt.Text
                                     ' deldat is the text the tab was opened with, which lets
-                                    ' uwagaki find the entry to replace. A tab with no stored
-                                    ' original is saved as a new entry.
+                                    ' uwagaki find the entry to replace.
                                     deldat = str
-                                    If str = "" Then
-                                        kousin()
-                                    Else
-                                        uwagaki()
-                                    End If
+                                    uwagaki()
                                     rt.Text = ""
                                     f1memo(cd) = ""
                                     rt.Focus()

@@ -290,12 +290,7 @@ Public Class Form2
             Else
                 F1.kousintxt = RichTextBox1.Text
                 F1.deldat = deldat
-                ' After an empty memo was saved there is no original to find: the text is added.
-                If deldat = "" Then
-                    F1.kousin()
-                Else
-                    F1.uwagaki()
-                End If
+                F1.uwagaki()
             End If
             ' The saved text becomes the new baseline for the change check in TextChanged.
             deldat = RichTextBox1.Text
@@ -360,11 +355,7 @@ Public Class Form2
             If mmg = MsgBoxResult.Yes Then
                 F1.kousintxt = RichTextBox1.Text
                 F1.deldat = deldat
-                If deldat = "" Then
-                    F1.kousin()
-                Else
-                    F1.uwagaki()
-                End If
+                F1.uwagaki()
             End If
         End If
     End Sub
