@@ -17,7 +17,7 @@ Partial Class Form2
     Friend WithEvents Timer2 As System.Windows.Forms.Timer
     Friend WithEvents MenuItemSelectAll As System.Windows.Forms.MenuItem
     Friend WithEvents RichTextBox1 As System.Windows.Forms.RichTextBox
-    Friend WithEvents ButtonUndo As System.Windows.Forms.Button
+    Friend WithEvents ButtonMojidaishou As System.Windows.Forms.Button
     Friend WithEvents ButtonClose As System.Windows.Forms.Button
     Friend WithEvents PictureBoxIndicator As System.Windows.Forms.PictureBox
     Friend WithEvents MenuItemCopy As System.Windows.Forms.MenuItem
@@ -46,7 +46,7 @@ Partial Class Form2
         Me.ButtonKousin = New System.Windows.Forms.Button
         Me.ButtonCopy = New System.Windows.Forms.Button
         Me.ButtonPaste = New System.Windows.Forms.Button
-        Me.ButtonUndo = New System.Windows.Forms.Button
+        Me.ButtonMojidaishou = New System.Windows.Forms.Button
         Me.ButtonPrint = New System.Windows.Forms.Button
         Me.ButtonClose = New System.Windows.Forms.Button
         Me.LabelHao = New System.Windows.Forms.Label
@@ -122,14 +122,14 @@ Partial Class Form2
         Me.ButtonPaste.TabIndex = 3
         Me.ButtonPaste.Text = "ペースト"
         '
-        'ButtonUndo
+        'ButtonMojidaishou
         '
-        Me.ButtonUndo.ForeColor = System.Drawing.Color.Blue
-        Me.ButtonUndo.Location = New System.Drawing.Point(164, 3)
-        Me.ButtonUndo.Name = "ButtonUndo"
-        Me.ButtonUndo.Size = New System.Drawing.Size(30, 22)
-        Me.ButtonUndo.TabIndex = 4
-        Me.ButtonUndo.Text = "ぁあ"
+        Me.ButtonMojidaishou.ForeColor = System.Drawing.Color.Blue
+        Me.ButtonMojidaishou.Location = New System.Drawing.Point(164, 3)
+        Me.ButtonMojidaishou.Name = "ButtonMojidaishou"
+        Me.ButtonMojidaishou.Size = New System.Drawing.Size(30, 22)
+        Me.ButtonMojidaishou.TabIndex = 4
+        Me.ButtonMojidaishou.Text = "ぁあ"
         '
         'ButtonPrint
         '
@@ -186,7 +186,7 @@ Partial Class Form2
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 12)
         Me.ClientSize = New System.Drawing.Size(356, 250)
-        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.RichTextBox1, Me.PictureBoxIndicator, Me.LabelHao, Me.ButtonClose, Me.ButtonPrint, Me.ButtonUndo, Me.ButtonPaste, Me.ButtonCopy, Me.ButtonKousin})
+        Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.RichTextBox1, Me.PictureBoxIndicator, Me.LabelHao, Me.ButtonClose, Me.ButtonPrint, Me.ButtonMojidaishou, Me.ButtonPaste, Me.ButtonCopy, Me.ButtonKousin})
         Me.DockPadding.Top = 28
         Me.Name = "Form2"
         Me.Text = "Form2"

@@ -319,7 +319,7 @@ Public Class Form2
     ''' writes with each non-ASCII character turned into hex digits), and the caret is put back to
     ''' its old position afterwards.
     ''' </summary>
-    Private Sub ButtonUndo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonUndo.Click
+    Private Sub ButtonMojidaishou_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonMojidaishou.Click
         Dim targetfont As New Font("ＭＳ ゴシック", 9)
         Dim savefont As New Font("ＭＳ ゴシック", 12)
         Static ffsw As Boolean = False

@@ -78,7 +78,7 @@ Public Class ReferenceWindowTests
         Raise(window.LabelHao, "Click", EventArgs.Empty)
         Assert.True(window.TopMost And window.PictureBoxIndicator.Visible)
         Dim before = window.RichTextBox1.Text
-        Click(window.ButtonUndo)
+        Click(window.ButtonMojidaishou)
         Assert.Equal(12, window.RichTextBox1.Font.SizeInPoints)
         Assert.Equal(before, window.RichTextBox1.Text)
     End Sub
