@@ -458,8 +458,7 @@ Public Class Form1
     ''' instead of opening tabs.
     ''' </summary>
     Private Sub ButtonSentaku_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSentaku.Click
-        Dim buli As Boolean = True
-        If ListBox2.Visible = buli Then
+        If ListBox2.Visible = True Then
             delhyouji()
         Else
             memohyouji()
@@ -477,7 +476,6 @@ Public Class Form1
     ''' the single to-do tab instead.
     ''' </summary>
     Sub memohyouji()
-        Dim buli As Boolean = True
         For i As Integer = 0 To ListBox1.SelectedItems.Count - 1
             ' The marker is matched without its leading space, so the to-do item is found wherever
             ' the marker sits in the text.
@@ -515,7 +513,7 @@ Public Class Form1
         ButtonUndo.Visible = True
         ButtonKousin.Visible = True
         ButtonKousin.Enabled = True
-        If ButtonDelete.Visible = buli Then
+        If ButtonDelete.Visible = True Then
             ButtonKousin.Enabled = True
         End If
         ButtonDelete.Enabled = True
@@ -679,12 +677,11 @@ Public Class Form1
         Dim rt As RichTextBox
         Dim cd As Integer
         Dim cd2 As String
-        Dim buli As Boolean = True
         If basho = 2 And ListBox1.Visible = False Then
             TextBox1.Text = ""
             TextBox1.Focus()
         Else
-            If ListBox1.Visible = buli Then
+            If ListBox1.Visible = True Then
                 TabControl1.Visible = True
                 ListBox1.Visible = False
                 ButtonSentaku.Visible = False
@@ -697,7 +694,7 @@ Public Class Form1
                 ButtonUndo.Visible = True
                 ButtonKousin.Visible = True
                 ButtonKousin.Enabled = True
-                If ButtonDelete.Visible = buli Then
+                If ButtonDelete.Visible = True Then
                     ButtonKousin.Enabled = True
                 End If
                 ButtonDelete.Enabled = True
@@ -736,7 +733,7 @@ Public Class Form1
                         kousintxt = rt.Text
                         todoclear()
                     Else
-                        If kakunin = buli Then
+                        If kakunin = True Then
                             Select Case MsgBox("メモデータを更新しますか？", MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation, "ATta! クリア 更新確認")
                                 Case MsgBoxResult.Yes
                                     kousintxt = rt.Text
@@ -1236,14 +1233,14 @@ Public Class Form1
     ''' open.
     ''' </summary>
     Private Sub Form1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        Dim buli As Boolean = True, rt As RichTextBox
+        Dim rt As RichTextBox
         rt = CType(TabControl1.SelectedTab.Controls(0), RichTextBox)
         Dim ch As Integer = 0
-        If ListBox1.Visible = buli Then
+        If ListBox1.Visible = True Then
             ch = 1
-        ElseIf ListBox2.Visible = buli Then
+        ElseIf ListBox2.Visible = True Then
             ch = 2
-        ElseIf RichTextBox1.Visible = buli Then
+        ElseIf RichTextBox1.Visible = True Then
             ch = 2
         End If
         ListBox1.Visible = False
@@ -1281,7 +1278,7 @@ Public Class Form1
             ButtonUndo.Visible = True
             ButtonKousin.Visible = True
             ButtonKousin.Enabled = True
-            If ButtonDelete.Visible = buli Then
+            If ButtonDelete.Visible = True Then
                 ButtonKousin.Enabled = True
             End If
             ButtonDelete.Enabled = True
@@ -1294,12 +1291,12 @@ Public Class Form1
 
 
     Private Sub ButtonEnd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonEnd.Click
-        Dim buli As Boolean = True, rt As RichTextBox
+        Dim rt As RichTextBox
         rt = CType(TabControl1.SelectedTab.Controls(0), RichTextBox)
         Dim ch As Integer = 0
-        If ListBox1.Visible = buli Then
+        If ListBox1.Visible = True Then
             ch = 1
-        ElseIf ListBox2.Visible = buli Then
+        ElseIf ListBox2.Visible = True Then
             ch = 2
         End If
         ListBox1.Visible = False
@@ -1335,7 +1332,7 @@ Public Class Form1
             ButtonKousin.Visible = True
             ButtonKousin.Enabled = True
             ButtonMojidaishou.Visible = True
-            If ButtonDelete.Visible = buli Then
+            If ButtonDelete.Visible = True Then
                 ButtonKousin.Enabled = True
             End If
             ButtonDelete.Enabled = True
@@ -1498,9 +1495,8 @@ Public Class Form1
     ''' result list is shown, and to search otherwise.
     ''' </summary>
     Private Sub TextBox1_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.Enter
-        Dim buli As Boolean = True
         ButtonKensaku.Visible = True
-        If ListBox1.Visible = buli Then
+        If ListBox1.Visible = True Then
             Me.AcceptButton = ButtonSiborikomi
         Else
             Me.AcceptButton = ButtonKensaku
@@ -1539,8 +1535,7 @@ Public Class Form1
     ''' the drag starts.
     ''' </summary>
     Private Sub TextBox1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TextBox1.MouseDown
-        Dim buli As Boolean = True
-        If ddsw = buli Then
+        If ddsw = True Then
             TextBox1.SelectionStart = ss
             TextBox1.SelectionLength = sl
         End If
@@ -1571,8 +1566,7 @@ Public Class Form1
     ''' user.
     ''' </summary>
     Private Sub TextBox1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.DoubleClick
-        Dim buli As Boolean = True
-        If ButtonKensaku.Visible = buli And TextBox1.Text.Length = 0 Then
+        If ButtonKensaku.Visible = True And TextBox1.Text.Length = 0 Then
             itiran()
         End If
         If TextBox1.Text.Length > 0 Then

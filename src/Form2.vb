@@ -80,15 +80,13 @@ Public Class Form2
 
     Private Sub RichTextBox1_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles RichTextBox1.DragDrop
 
-        Dim tfg As Boolean = True
-
         If e.Data.GetDataPresent(DataFormats.Text) Then
             ' The drop point becomes the insertion point. (Mono's RichTextBox does not move its caret
             ' during a drag.)
             RichTextBox1.Select(RichTextBox1.GetCharIndexFromPosition(RichTextBox1.PointToClient(New Point(e.X, e.Y))), 0)
             ' cfsw is True when the drag started over this form. Otherwise a drop whose text
             ' equals the selection taken at the last press is refused.
-            If cfsw = tfg Then
+            If cfsw = True Then
                 ' Drops strictly inside the original selection are ignored. With ss=5 and sl=3,
                 ' positions 6 to 8 do nothing, while 5 and 9 insert the text.
                 If RichTextBox1.SelectionStart <= ss Or RichTextBox1.SelectionStart > ss + sl Then
@@ -128,8 +126,7 @@ Public Class Form2
 
         ' Mono's RichTextBox collapses the selection on a press before this runs. The range recorded
         ' in MouseMove is put back before the drag starts.
-        Dim buli As Boolean = True
-        If ddsw = buli Then
+        If ddsw = True Then
             RichTextBox1.SelectionStart = ss
             RichTextBox1.SelectionLength = sl
         End If
@@ -272,8 +269,6 @@ Public Class Form2
         ButtonKousin.Enabled = kousin
     End Sub
     Public Sub f2kousin()
-        Dim sd As Boolean = True
-
         If InStr(RichTextBox1.Text, """") Then
             MsgBox("このメモデータには半角の "" が含まれているためこのままでは保存できません！" & vbCrLf & _
                 "右クリックメニューから処理を選択して下さい。", MsgBoxStyle.OkOnly, "ATta! 更新エラー")
@@ -296,7 +291,7 @@ Public Class Form2
             deldat = RichTextBox1.Text
         End If
         RichTextBox1.Focus()
-        If kousin = sd Then
+        If kousin = True Then
             F1.sanshouint -= 1
         End If
         kousin = False
@@ -343,14 +338,13 @@ Public Class Form2
 
     Private Sub Form2_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim mmg As MsgBoxResult
-        Dim sb As Boolean = True
 
         ' The counter is lowered before the prompt, whichever answer is given.
-        If Me.Text() <> " あった！  <<To Do Memo>>" And kousin = sb Then
+        If Me.Text() <> " あった！  <<To Do Memo>>" And kousin = True Then
             F1.sanshouint -= 1
         End If
 
-        If kousin = sb AndAlso Me.Text() <> " あった！  <<To Do Memo>>" Then
+        If kousin = True AndAlso Me.Text() <> " あった！  <<To Do Memo>>" Then
             mmg = MsgBox("メモデータを更新しますか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "ATta! 参照画面 更新確認")
             If mmg = MsgBoxResult.Yes Then
                 F1.kousintxt = RichTextBox1.Text

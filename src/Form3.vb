@@ -24,13 +24,11 @@ Public Class Form3
     End Sub
 
     Private Sub RichTextBox1_DragDrop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles RichTextBox1.DragDrop
-        Dim sy As Boolean
-        sy = True
         If e.Data.GetDataPresent(DataFormats.Text) Then
             ' The drop point becomes the insertion point. (Mono's RichTextBox does not move its caret
             ' during a drag.)
             RichTextBox1.Select(RichTextBox1.GetCharIndexFromPosition(RichTextBox1.PointToClient(New Point(e.X, e.Y))), 0)
-            If cfsw = sy Then
+            If cfsw = True Then
                 ' Inserts only when the drop point is outside the text selected at mouse-down.
                 ' With ss=10 and sl=5, positions 11 to 15 are ignored; 10 and 16 accept the drop.
                 If RichTextBox1.SelectionStart <= ss Or RichTextBox1.SelectionStart > ss + sl Then '空白部の判定
@@ -96,8 +94,7 @@ Public Class Form3
         cn = cn + 1
         ' Mono's RichTextBox collapses the selection on a press before this runs. The range recorded
         ' in MouseMove is put back before the drag starts.
-        Dim buli As Boolean = True
-        If ddsw = buli Then
+        If ddsw = True Then
             RichTextBox1.SelectionStart = ss
             RichTextBox1.SelectionLength = sl
         End If
