@@ -489,7 +489,7 @@ Public Class Form1
             fm.MdiParent = Me
             fm.Show()
             fm.RichTextBox1.Text = memo
-            Dim tabh As String = CStr(Mid(ListBox1.SelectedItems(i), 1, 10))
+            Dim tabh As String = Mid(ListBox1.SelectedItems(i), 1, 10)
             Dim midT As New TabPage
             midT.Text = tabh
             Me.TabControl1.TabPages.Add(midT)
@@ -804,7 +804,7 @@ Public Class Form1
     ''' st = 1 becomes {"", B}. Callers only reach this for tabs other than tab 0.
     ''' </summary>
     Sub delpage()
-        Dim st As Integer = TabControl1.SelectedIndex, i As Integer, rt As RichTextBox
+        Dim st As Integer = TabControl1.SelectedIndex, i As Integer
         '削除したページ配列を方向も変えず詰めた新しい配列に移す
         ReDim dat2(UBound(f1memo) - 1)
         For i = 0 To st - 1
@@ -818,7 +818,6 @@ Public Class Form1
         ' tab while the focus is inside it, and leaves the next tab unshown after a middle one.)
         TabControl1.SelectedIndex = st - 1
         TabControl1.TabPages.Remove(TabControl1.TabPages(st))
-        rt = CType(TabControl1.SelectedTab.Controls(0), RichTextBox)
         cn = cn - 1
     End Sub
 
@@ -1578,7 +1577,7 @@ Public Class Form1
     Private Sub MenuItemHozon_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemHozon.Click
         ' Export writes the tab texts to name.ahd and their count to name.ahi. Tab 0 is included
         ' only when it has text and the user agrees. To-do tabs are skipped and lower the count.
-        Dim j As Integer, e5 As Integer, rt As RichTextBox
+        Dim j As Integer, rt As RichTextBox
         ' When only tab 0 is open and it is empty, there is nothing to export.
         If cn = 1 And TabControl1.TabPages(0).Controls(0).Text = "" Then
             MsgBox("保存するデータがありません！" + vbCrLf + "あった！本体で保存するデータを開いてから【メモデータの保存】を選択して下さい。", MsgBoxStyle.Exclamation, "ATta! メモデータ保存 不可能")
@@ -1595,12 +1594,11 @@ Public Class Form1
         ihfn = s + ".ahi"
         ' File 6 stays open through the loop, and hozonkakikomi writes each record to it.
         FileOpen(6, dhfn, OpenMode.Output)
-        e5 = 0
         Dim result As MsgBoxResult
-        If e5 = 0 And TabControl1.TabPages(e5).Controls(0).Text <> "" Then
+        If TabControl1.TabPages(0).Controls(0).Text <> "" Then
             result = MsgBox("書込み専用メモの内容も保存しますか？", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "ATta! メモデータ保存")
             If result = MsgBoxResult.Yes Then
-                dhdat = TabControl1.TabPages(e5).Controls(0).Text
+                dhdat = TabControl1.TabPages(0).Controls(0).Text
                 dhidat = cn
                 Call hozonkakikomi()
             Else
@@ -1608,7 +1606,7 @@ Public Class Form1
                 rt.Focus()
             End If
         End If
-        If e5 = 0 And TabControl1.TabPages(e5).Controls(0).Text = "" Then
+        If TabControl1.TabPages(0).Controls(0).Text = "" Then
             ' Without tab 0, the count starts at the number of opened memo tabs.
             dhidat = cn - 1
         End If
@@ -1622,7 +1620,6 @@ Public Class Form1
                 FileClose(7)
             Else
                 dhdat = TabControl1.TabPages(j).Controls(0).Text
-                dhidat = dhidat
                 Call hozonkakikomi()
             End If
         Next j
@@ -1648,9 +1645,8 @@ Public Class Form1
     ''' and adds each entry through kousin.
     ''' </summary>
     Private Sub MenuItemTougou_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemTougou.Click
-        Dim rt As RichTextBox, hza() As String, izta As String, hoza As String, sr() As String
+        Dim hza() As String, izta As String, hoza As String, sr() As String
         Dim st2 As Integer, sw3 As Integer
-        rt = CType(TabControl1.SelectedTab.Controls(0), RichTextBox)
         OpenFileDialog1.Filter = "あった！保存メモデータ(*.ahd)|*.ahd|あった！メインデータ(memodata.had)|memodata.had"
         If OpenFileDialog1.ShowDialog() = DialogResult.Cancel Then
             Exit Sub
