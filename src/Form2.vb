@@ -189,7 +189,7 @@ Public Class Form2
 
     End Sub
     Private Sub RichTextBox1_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles RichTextBox1.MouseEnter
-        Dim tstst As String
+        Dim snm As String
         Dim fg As Form
         ' ActiveForm is Nothing when another application is active, so the drag is treated as
         ' coming from outside.
@@ -198,9 +198,9 @@ Public Class Form2
             cfsw = False
             Exit Sub
         End If
-        tstst = Form.ActiveForm.Name
+        snm = Form.ActiveForm.Name
         ' Any window named Form2 matches, not only this instance.
-        If tstst = "Form2" Then
+        If snm = "Form2" Then
             cfsw = True
             Exit Sub
         Else
