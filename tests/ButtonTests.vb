@@ -1,4 +1,4 @@
-''' <summary>Jobs 14 to 18: copy / paste, undo, print, font size and always on top.</summary>
+''' <summary>Copy / paste, undo, print, font size and always on top.</summary>
 Public Class ButtonTests
     Inherits MemoTest
 

@@ -1,4 +1,4 @@
-''' <summary>Job 2: a .txt file given on the command line opens in tab 0.</summary>
+''' <summary>A .txt file given on the command line opens in tab 0.</summary>
 Public Class CommandLineTests
     Inherits MemoTest
 

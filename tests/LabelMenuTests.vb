@@ -1,4 +1,4 @@
-''' <summary>Jobs 19 to 23, the 好Hao label's menu: text files, export, import and backup.</summary>
+''' <summary>The 好Hao label's menu: text files, export, import and backup.</summary>
 Public Class LabelMenuTests
     Inherits MemoTest
 

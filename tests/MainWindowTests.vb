@@ -1,4 +1,4 @@
-''' <summary>Jobs 3 to 12 of the main window, one test each, then the rules they rest on.</summary>
+''' <summary>The main window, one test for each of its tasks, then the rules they rest on.</summary>
 Public Class MainWindowTests
     Inherits MemoTest
 
@@ -189,7 +189,7 @@ Public Class MainWindowTests
         Assert.Equal({"beta changed" & Pad, "alpha"}, Stored())
     End Sub
 
-    ' The rules the jobs rest on.
+    ' The rules the tasks rest on.
 
     <Fact>
     Sub SearchWithoutHitListsThePreviousResultAsStoredNow()

@@ -1,4 +1,4 @@
-''' <summary>Jobs 24 to 26: quitting, the memo pane's menu (Form3) and drag and drop.</summary>
+''' <summary>Quitting, the memo pane's menu (Form3) and drag and drop.</summary>
 Public Class PaneTests
     Inherits MemoTest
 

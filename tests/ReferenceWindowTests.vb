@@ -1,4 +1,4 @@
-''' <summary>Job 13: the reference window (Form2).</summary>
+''' <summary>The reference window (Form2).</summary>
 Public Class ReferenceWindowTests
     Inherits MemoTest
 

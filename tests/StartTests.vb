@@ -1,4 +1,4 @@
-''' <summary>Job 1: first start and load.</summary>
+''' <summary>First start and load.</summary>
 Public Class StartTests
     Inherits MemoTest
 
